@@ -140,6 +140,9 @@ Public Class MainForm
         If DisconnectButton.Enabled Then
             Call DisconnectButton_Click(sender, Nothing)
         End If
+        ' Mono's NotifyIcon does not join the components container that Dispose empties; left to
+        ' its finalizer, leaving the tray can hang the exit.
+        ico1.Dispose()
     End Sub
 
     Private Sub DisconnectButton_Click(sender As Object, e As System.EventArgs) Handles DisconnectButton.Click
@@ -232,6 +235,10 @@ Public Class MainForm
     Private Sub ico1_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ico1.MouseDoubleClick
         Me.Visible = True
         Me.WindowState = FormWindowState.Normal
+        ' Under Mono, showing the minimized form minimizes it again and Resize hides it; once the
+        ' restore is processed, showing it again keeps it.
+        Application.DoEvents()
+        Me.Visible = True
     End Sub
 
     Private Sub 退出XToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 退出XToolStripMenuItem.Click
