@@ -117,10 +117,10 @@ Public Class RasDialer
     ' Runs raise on the synchronizing object's thread, unless the attempt was cancelled or the
     ' dialer disposed by then.
     Private Sub Post(handle As RasHandle, raise As Action)
+        If handle IsNot attempt Then Return
         Dim run As Action = Sub()
                                 If handle Is attempt Then raise()
                             End Sub
-        If handle IsNot attempt Then Return
         If SynchronizingObject Is Nothing Then
             run()
             Return

@@ -19,10 +19,10 @@ Public Class RasDevice
         Me.Name = name
     End Sub
 
-    ' Every stand-in device is a VPN device, so the type only fits Vpn.
+    ' Every stand-in device is a VPN device, the only type there is, so the name alone decides.
     Public Shared Function GetDeviceByName(name As String, deviceType As RasDeviceType) As RasDevice
         For Each deviceName As String In Names
-            If deviceType = RasDeviceType.Vpn AndAlso deviceName.Contains(name) Then Return New RasDevice(deviceName)
+            If deviceName.Contains(name) Then Return New RasDevice(deviceName)
         Next
         Return Nothing
     End Function
