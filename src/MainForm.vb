@@ -172,8 +172,7 @@ Public Class MainForm
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As System.EventArgs) Handles Timer1.Tick
-        Dim Ends As Date = Now()
-        Dim d As TimeSpan = Ends.Subtract(Start)
+        Dim d As TimeSpan = Now.Subtract(Start)
         ' Parts are not zero-padded, e.g. 1 day, 2 h, 5 min, 9 s shows "1 天 2:5:9".
         ConnLong.Text = d.Days & " 天 " & d.Hours & ":" & d.Minutes & ":" & d.Seconds
     End Sub
