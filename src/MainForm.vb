@@ -189,20 +189,20 @@ Public Class MainForm
                     Exit Sub
                 End If
 
-                Dim a As New StringBuilder
-                a.AppendLine("69.63.181.15 www.facebook.com")
-                a.AppendLine("69.63.181.15 facebook.com")
-                a.AppendLine("66.220.146.28 login.facebook.com")
-                a.AppendLine("72.246.31.26 static.ak.fbcdn.net")
-                a.AppendLine("72.246.30.72 a1725.l.akamai.net")
-                a.AppendLine("72.246.30.10 profile.ak.fbcdn.net")
-                a.AppendLine("64.132.49.137 b.static.ak.fbcdn.net")
+                Dim hostsBlock As New StringBuilder
+                hostsBlock.AppendLine("69.63.181.15 www.facebook.com")
+                hostsBlock.AppendLine("69.63.181.15 facebook.com")
+                hostsBlock.AppendLine("66.220.146.28 login.facebook.com")
+                hostsBlock.AppendLine("72.246.31.26 static.ak.fbcdn.net")
+                hostsBlock.AppendLine("72.246.30.72 a1725.l.akamai.net")
+                hostsBlock.AppendLine("72.246.30.10 profile.ak.fbcdn.net")
+                hostsBlock.AppendLine("64.132.49.137 b.static.ak.fbcdn.net")
 
                 'check existing content
                 Using sr As New StreamReader(ofd.FileName)
                     ' Counts as set only if the whole block appears unchanged. A partial match
                     ' appends the full block again.
-                    If InStr(sr.ReadToEnd(), a.ToString()) Then
+                    If InStr(sr.ReadToEnd(), hostsBlock.ToString()) Then
                         MsgBox("已经设置过, 无需再次设置!", MsgBoxStyle.Exclamation)
                         Exit Sub
                     End If
@@ -213,7 +213,7 @@ Public Class MainForm
                     ' Starts the block on its own line even when the file does not end with a
                     ' newline.
                     sw.WriteLine()
-                    sw.WriteLine(a.ToString())
+                    sw.WriteLine(hostsBlock.ToString())
                 End Using
 
                 MsgBox("设置成功!", MsgBoxStyle.Information)
