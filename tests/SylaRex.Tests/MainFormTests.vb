@@ -1,4 +1,4 @@
-' Runs the jobs of MainForm as the program does: the form is shown, its buttons pressed, and its
+' Drives MainForm as the program does: the form is shown, its buttons pressed, and its
 ' events pumped with a bounded wait. All tests are in this one class, so they run one at a time:
 ' they share the display and the phone book file.
 Public Class MainFormTests
